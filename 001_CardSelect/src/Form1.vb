@@ -234,18 +234,18 @@ Public Class Form1
         End Select
     End Sub
 
-    Private Sub Panel2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel2.Click
+    Private Sub Panel2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel2.Click, Label2.Click
         PreviousButton()
     End Sub
 
-    Private Sub Panel3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel3.Click
+    Private Sub Panel3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel3.Click, Label3.Click
         NextButton()
     End Sub
 
     ''' <summary>
     ''' The button turns gray while pressed and returns to Gainsboro on release.
     ''' </summary>
-    Private Sub Panel2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel2.MouseDown
+    Private Sub Panel2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel2.MouseDown, Label2.MouseDown
         Dim pressKey2 As Windows.Forms.MouseButtons = e.Button
         Select Case pressKey2
             Case Windows.Forms.MouseButtons.Left
@@ -254,7 +254,7 @@ Public Class Form1
     End Sub
 
 
-    Private Sub Panel2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel2.MouseUp
+    Private Sub Panel2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel2.MouseUp, Label2.MouseUp
         Dim pressKey2 As Windows.Forms.MouseButtons = e.Button
         Select Case pressKey2
             Case Windows.Forms.MouseButtons.Left
@@ -262,7 +262,7 @@ Public Class Form1
         End Select
     End Sub
 
-    Private Sub Panel3_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel3.MouseDown
+    Private Sub Panel3_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel3.MouseDown, Label3.MouseDown
         Dim pressKey2 As Windows.Forms.MouseButtons = e.Button
         Select Case pressKey2
             Case Windows.Forms.MouseButtons.Left
@@ -270,7 +270,7 @@ Public Class Form1
         End Select
     End Sub
 
-    Private Sub Panel3_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel3.MouseUp
+    Private Sub Panel3_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel3.MouseUp, Label3.MouseUp
         Dim pressKey2 As Windows.Forms.MouseButtons = e.Button
         Select Case pressKey2
             Case Windows.Forms.MouseButtons.Left

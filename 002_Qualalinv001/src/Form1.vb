@@ -109,8 +109,8 @@ Partial Public Class Form1
                 ' y is the horizontal offset (28) and x the vertical offset (1).
                 Dim x As Integer = 1
                 Dim y As Integer = 28
-                ' The image comes from index no-1+ImageNo, but the PictureBox stores i. A click
-                ' opens the card at i, so the two match only while beginNo equals ImageNo.
+                ' The image, the caption and the PictureBox's Text all use index no-1+ImageNo, so a
+                ' click opens the card shown.
                 mImage = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\image70\" & imageArray(no - 1 + Module1.ImageNo).ToString())
                 ' Saved so that returning to this screen shows the same page.
                 Module1.selectedImageNo = Module1.ImageNo                                                                         'TOPに戻った時に表示する画像№をセット
@@ -118,7 +118,7 @@ Partial Public Class Form1
 
                 Dim pic As New PictureBox
                 With pic
-                    .Text = i.ToString()
+                    .Text = (no - 1 + Module1.ImageNo).ToString()
                     .Width = 70
                     .Height = 70
                     .Location = New Point(myX + y, myY + x)
@@ -160,7 +160,7 @@ Partial Public Class Form1
         Dim pic As PictureBox = CType(sender, PictureBox)
         picNo = pic.Text                                                                                  '画像番号をセット
         pic.BackColor = Color.Red                                                                         '選択した画像の背景色を「赤」にする
-        ' pic.Text holds the catalogue index i from ImageShowGo, not a page number.
+        ' pic.Text holds the catalogue index of the card shown, not a page number.
         Dim pageNo As Integer = Integer.Parse(picNo)
         selectImageName = imageArray(pageNo)                                                              '選択した画像ファイル名をセット
         Module1.selectTitle = altArray(pageNo)
@@ -169,7 +169,6 @@ Partial Public Class Form1
         Module1.last = Module1.lastNo
         ' Tells the next Form1 load to restore the saved page from begin and last.
         Module1.allNo = 1
-        mImage.Dispose()
         '=========================================================================================================================
         'XMLの操作(.Net)
         '同じ名前のXMLが存在すると上書きされる
@@ -280,42 +279,41 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Form1_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
-        Me.Dispose()
     End Sub
 
-    Private Sub Panel2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel2.Click
+    Private Sub Panel2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel2.Click, Label2.Click
         PreviousButton()
     End Sub
 
-    Private Sub Panel3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel3.Click
+    Private Sub Panel3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel3.Click, Label3.Click
         NextButton()
     End Sub
 
     ''' <summary>
     ''' MouseDown and MouseUp only tint the arrow panel to show the press. Paging happens on Click.
     ''' </summary>
-    Private Sub Panel2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel2.MouseDown
+    Private Sub Panel2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel2.MouseDown, Label2.MouseDown
         Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
                 Panel2.BackColor = Color.Gray
         End Select
     End Sub
 
-    Private Sub Panel2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel2.MouseUp
+    Private Sub Panel2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel2.MouseUp, Label2.MouseUp
         Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
                 Panel2.BackColor = Color.Gainsboro
         End Select
     End Sub
 
-    Private Sub Panel3_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel3.MouseDown
+    Private Sub Panel3_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel3.MouseDown, Label3.MouseDown
         Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
                 Panel3.BackColor = Color.Gray
         End Select
     End Sub
 
-    Private Sub Panel3_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel3.MouseUp
+    Private Sub Panel3_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel3.MouseUp, Label3.MouseUp
         Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
                 Panel3.BackColor = Color.Gainsboro

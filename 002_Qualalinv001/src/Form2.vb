@@ -102,8 +102,6 @@ Public Class Form2
             selectTitle = readTitle
         End If
 
-        ' A Bitmap built from a file keeps that file open until it is disposed. Button1_Click
-        ' disposes it before leaving the screen.
         myImage = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\image160\" + showImage)
         PictureBox1.Image = myImage
         Label8.Text = selectTitle
@@ -170,9 +168,6 @@ Public Class Form2
         End If
 
 
-        '色滑りプログラムに利用する
-        blinkNo = 0
-
         timeCount = 0
         timeCount2 = 0.0
         check = 0
@@ -189,12 +184,8 @@ Public Class Form2
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
-        ' The picture's file stays open until this Dispose call.
-        myImage.Dispose()
-
         If btn4Check = 2525 Then
             myTimer.Enabled = False
-            myTimer.Interval = 0
             myTimer.Dispose()
         End If
 
@@ -294,7 +285,6 @@ Public Class Form2
             circleGraphic.DrawEllipse(p, c_r1)
         Next
 
-        circleGraphic.Dispose()
 
         Return circleBmp
 
@@ -342,7 +332,6 @@ Public Class Form2
             VariableClear()
 
             myTimer.Dispose()
-            circleGraphic.Dispose()
 
         Else
 
@@ -450,7 +439,6 @@ Public Class Form2
             r1 = New Rectangle(0 + i_no * 23, 0, 23, 23)
             g.DrawRectangle(e, r1) '외각선
         Next
-        g.Dispose()
 
         Return bmp
     End Function
@@ -490,7 +478,6 @@ Public Class Form2
             VariableClear()
 
             myTimer.Dispose()
-            g.Dispose()
 
         Else
 
@@ -570,7 +557,6 @@ Public Class Form2
 
         Next
 
-        rectGraphic.Dispose()
         Return rectBmp
     End Function
 
@@ -611,7 +597,6 @@ Public Class Form2
             VariableClear()
 
             myTimer.Dispose()
-            rectGraphic.Dispose()
 
         Else
 
@@ -691,7 +676,6 @@ Public Class Form2
 
         colorg.DrawRectangle(a, r1) '外郭線
 
-        colorg.Dispose()
         Return bmp
 
     End Function
@@ -728,7 +712,6 @@ Public Class Form2
             VariableClear()
 
             myTimer.Dispose()
-            colorg.Dispose()
 
         Else
 
@@ -1056,7 +1039,6 @@ Public Class Form2
                 Label5.Visible = True
                 Label7.Visible = True
 
-                myTimer.Interval = 0
                 myTimer.Dispose()
 
                 ' check records which shape's Graphics is in use: 1 circle, 2 square, 3 rectangle,
@@ -1232,7 +1214,6 @@ Public Class Form2
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
 
         myTimer.Enabled = False
-        myTimer.Interval = 0
 
         ' A value of 1 makes VariableClear open Form4 rather than Form5.
         Image_checkNo = 1
@@ -1424,7 +1405,6 @@ Public Class Form2
 #Region " Form2_Disposed "
 
     Private Sub Form2_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
-        Me.Dispose()
     End Sub
 
 #End Region

@@ -124,6 +124,5 @@ Public Class Form3
     End Sub
 
     Private Sub Form3_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
-        Me.Dispose()
     End Sub
 End Class

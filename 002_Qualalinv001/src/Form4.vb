@@ -84,7 +84,6 @@ Public Class Form4
     End Sub
 
     Private Sub Form4_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
-        Me.Dispose()
     End Sub
 End Class
 

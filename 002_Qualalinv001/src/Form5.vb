@@ -73,7 +73,6 @@ Public Class Form5
     End Sub
 
     Private Sub Form5_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
-        Me.Dispose()
     End Sub
 
     ''' <summary>

@@ -48,7 +48,6 @@ Public Class qualalin_welvira3
             ProgressBar1.Value += 1
         Else
             Dim myForm1 As New Form1()
-            myTimer.Interval = 0
             myTimer.Enabled = False
             myTimer.Dispose()
             waitingClose()
@@ -65,7 +64,6 @@ Public Class qualalin_welvira3
     End Sub
 
     Private Sub qualalin_welvira3_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
-        Me.Dispose()
     End Sub
 
     Private Sub Label1_ParentChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label1.ParentChanged

@@ -45,7 +45,6 @@ Public Class waiting
         If ProgressBar1.Value < ProgressBar1.Maximum Then
             ProgressBar1.Value += 1
         Else
-            myTimer.Interval = 0
             myTimer.Enabled = False
             myTimer.Dispose()
             waitingClose()
@@ -63,7 +62,6 @@ Public Class waiting
     End Sub
 
     Private Sub waiting_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
-        Me.Dispose()
     End Sub
 
     Private Sub Label1_ParentChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label1.ParentChanged
