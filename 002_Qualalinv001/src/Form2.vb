@@ -285,7 +285,6 @@ Public Class Form2
             circleGraphic.DrawEllipse(p, c_r1)
         Next
 
-
         Return circleBmp
 
     End Function
