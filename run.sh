@@ -22,13 +22,9 @@ export LD_LIBRARY_PATH="$root/stubs/bin${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
 link_pictures() {
     local dir=$1 f rel
     while IFS= read -r -d '' f; do
-        rel=${f#"$card"/}
-        ln -sfn "$f" "$dir/\\ﾒﾓﾘ ｶｰﾄﾞ\\${rel//\//\\}"
-    done < <(find "$card" -name '*.gif' -print0)
-    while IFS= read -r -d '' f; do
-        rel=${f#"$files"/}
-        ln -sfn "$f" "$dir/\\Program Files\\${rel//\//\\}"
-    done < <(find "$files" -name '*.gif' -print0)
+        rel=${f#/}
+        ln -sfn "$f" "$dir/\\${rel//\//\\}"
+    done < <(find "/ﾒﾓﾘ ｶｰﾄﾞ/" "/Program Files/" -name '*.gif' -print0)
 }
 
 dotnet build "$root/Qualalin.slnx" -nologo -v q
