@@ -201,8 +201,12 @@ Public Class Form1
 
     Sub NextButton()
         imageNo += imageCount
-        ' Clearing first removes the previous page's boxes and labels. Without it, new boxes would
-        ' stack on old ones.
+        ' The previous page's boxes, labels and pictures are disposed and removed first, so new
+        ' boxes do not stack on old ones.
+        For i As Integer = Panel1.Controls.Count - 1 To 0 Step -1
+            If TypeOf Panel1.Controls(i) Is PictureBox Then CType(Panel1.Controls(i), PictureBox).Image.Dispose()
+            Panel1.Controls(i).Dispose()
+        Next
         Panel1.Controls.Clear()
         ' Equals imageNo / 6 + 1 for multiples of six. For example, imageNo 12 gives page 3.
         pageNo = (imageNo + imageCount) / imageCount
@@ -210,13 +214,17 @@ Public Class Form1
     End Sub
 
     Sub PreviousButton()
-        If imageNo = 0 Then
-            ' Going back from the first page jumps to the last full page. With 20 cards, imageNo
-            ' becomes 14, and 14 / 6 + 1 rounds to page 3.
+        If imageNo < imageCount Then
+            ' Going back from the first page (a start below 6) jumps to the last full page. With 20
+            ' cards, imageNo becomes 14, and 14 / 6 + 1 rounds to page 3.
             imageNo = imageArray.Count - imageCount
         Else
             imageNo -= imageCount
         End If
+        For i As Integer = Panel1.Controls.Count - 1 To 0 Step -1
+            If TypeOf Panel1.Controls(i) Is PictureBox Then CType(Panel1.Controls(i), PictureBox).Image.Dispose()
+            Panel1.Controls(i).Dispose()
+        Next
         Panel1.Controls.Clear()
         pageNo = (imageNo / imageCount) + 1
         ImageShowGo()

@@ -222,7 +222,12 @@ Partial Public Class Form1
 
     Sub NextButton()
         Module1.ImageNo = Module1.ImageNo + imageCount
-        ' Clearing removes the previous page's cards before the new ones are added.
+        ' The previous page's cards and their pictures are disposed and removed before the new
+        ' ones are added.
+        For i As Integer = Panel1.Controls.Count - 1 To 0 Step -1
+            If TypeOf Panel1.Controls(i) Is PictureBox Then CType(Panel1.Controls(i), PictureBox).Image.Dispose()
+            Panel1.Controls(i).Dispose()
+        Next
         Panel1.Controls.Clear()
         ' Computed after the increment: ImageNo 0 becomes 6, so PageNo is 12/6 = 2.
         Module1.PageNo = (Module1.ImageNo + imageCount) / imageCount                         '現在のページ№をセット
@@ -231,13 +236,17 @@ Partial Public Class Form1
     End Sub
 
     Sub PreviousButton()
-        ' From the first page, Previous jumps to Count-6 rather than to the start of the last
-        ' page. With 114 images that is 108 (page 19), with 20 it is 14.
-        If Module1.ImageNo = 0 Then
+        ' From the first page (a start below 6), Previous jumps to Count-6 rather than to the start
+        ' of the last page. With 114 images that is 108 (page 19), with 20 it is 14.
+        If Module1.ImageNo < imageCount Then
             Module1.ImageNo = imageArray.Count - imageCount
         Else
             Module1.ImageNo = Module1.ImageNo - imageCount
         End If
+        For i As Integer = Panel1.Controls.Count - 1 To 0 Step -1
+            If TypeOf Panel1.Controls(i) Is PictureBox Then CType(Panel1.Controls(i), PictureBox).Image.Dispose()
+            Panel1.Controls(i).Dispose()
+        Next
         Panel1.Controls.Clear()
         Module1.PageNo = Module1.ImageNo / imageCount + 1                               '現在のページ№をセット
         Module1.allNo = 0
@@ -273,9 +282,7 @@ Partial Public Class Form1
     End Sub
 
     Sub form1Close()
-        Dim openForm1 As New Form1
-        openForm1.Close()
-        openForm1 = Nothing
+        Me.Close()
     End Sub
 
     Private Sub Form1_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed

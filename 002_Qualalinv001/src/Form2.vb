@@ -1391,11 +1391,7 @@ Public Class Form2
 
     Public Sub form2Close()
 
-        Dim selectFrm As Form2
-        selectFrm = New Form2
-
-        selectFrm.Close()
-        selectFrm = Nothing
+        Me.Close()
 
     End Sub
 

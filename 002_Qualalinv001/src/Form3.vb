@@ -116,11 +116,12 @@ Public Class Form3
         myWaiting.Show()
         '----------------
     End Sub
+    ''' <summary>
+    ''' Closes this menu. The first menu, the one Main runs, is only hidden: closing it would end
+    ''' the program.
+    ''' </summary>
     Public Sub topClose()
-        Dim cWindow As Form3 '同じクラスをインスタンス化
-        cWindow = New Form3 'インスタンス生成
-        cWindow.Close() '自分を閉じる
-        cWindow = Nothing '後片付け
+        If Me Is Application.OpenForms(0) Then Me.Hide() Else Me.Close() '自分を閉じる
     End Sub
 
     Private Sub Form3_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed

@@ -78,9 +78,7 @@ Public Class Form4
     End Sub
 
     Public Sub form4Close()
-        Dim Form1 As New Form4()
-        Form1.Close()
-        Form1 = Nothing
+        Me.Close()
     End Sub
 
     Private Sub Form4_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed

@@ -67,9 +67,7 @@ Public Class Form5
     End Sub
 
     Public Sub form5Close()
-        Dim Form1 As New Form5()
-        Form1.Close()
-        Form1 = Nothing
+        Me.Close()
     End Sub
 
     Private Sub Form5_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed

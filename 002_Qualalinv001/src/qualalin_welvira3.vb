@@ -57,10 +57,8 @@ Public Class qualalin_welvira3
     End Sub
 
     Public Sub waitingClose()
-        Dim cWindow As qualalin_welvira3 '同じクラスをインスタンス化
-        cWindow = New qualalin_welvira3 'インスタンス生成
-        cWindow.Close() '自分を閉じる
-        cWindow = Nothing '後片付け
+        PictureBox1.Image.Dispose()
+        Me.Close() '自分を閉じる
     End Sub
 
     Private Sub qualalin_welvira3_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed

@@ -48,17 +48,14 @@ Public Class waiting
             myTimer.Enabled = False
             myTimer.Dispose()
             waitingClose()
-            Dim myForm1 As New Form1()
             myForm1.Show()
 
         End If
     End Sub
 
     Public Sub waitingClose()
-        Dim cWindow As waiting '同じクラスをインスタンス化
-        cWindow = New waiting 'インスタンス生成
-        cWindow.Close() '自分を閉じる
-        cWindow = Nothing '後片付け
+        PictureBox1.Image.Dispose()
+        Me.Close() '自分を閉じる
     End Sub
 
     Private Sub waiting_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed

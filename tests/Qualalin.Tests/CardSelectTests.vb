@@ -37,6 +37,10 @@ Public Class CardSelectTests
                    Assert.Equal("3/3 そうじ,おやつ,ひるね,あそび,うんどう,ねる", Page(form))
                    Ui.Raise(form, "OnKeyDown", New KeyEventArgs(Keys.Left))
                    Assert.StartsWith("2/3 しゅくだい", Page(form))
+                   Ui.Tap(form.Panel2)
+                   Assert.StartsWith("1/3 ごはん", Page(form))
+                   Ui.Tap(form.Panel2)
+                   Assert.StartsWith("3/3 そうじ", Page(form))
                End Sub)
     End Sub
 

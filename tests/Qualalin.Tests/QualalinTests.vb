@@ -73,8 +73,10 @@ Public Class QualalinTests
                    Dim pictures = {menu.PictureBox1, menu.PictureBox2, menu.PictureBox3, menu.PictureBox4, menu.PictureBox5, menu.PictureBox6, menu.PictureBox7}
                    Assert.All(pictures, Sub(p) Assert.Equal(p.Size, p.Image.Size))
                    Ui.Tap(menu.PictureBox3)
-                   Assert.NotNull(Ui.Open(Of waiting)())
+                   Dim wait = Ui.Open(Of waiting)()
+                   Assert.NotNull(wait)
                    Assert.StartsWith("1/3 はみがき", Page(NextCardScreen()))
+                   Assert.True(wait.IsDisposed)
                End Sub)
     End Sub
 
@@ -88,8 +90,15 @@ Public Class QualalinTests
                    Assert.StartsWith("1/3 はみがき", Page(form))
                    Ui.Tap(form.Label3)
                    Assert.StartsWith("2/3 さんぽ", Page(form))
+                   For i = 1 To 4
+                       Ui.Tap(form.Label2)
+                   Next
+                   Assert.StartsWith("1/3 ごはん", Page(form))
+                   Ui.Tap(form.Label2)
+                   Assert.StartsWith("3/3 そうじ", Page(form))
                    Ui.Tap(form.Button3)
                    Assert.NotNull(Ui.Open(Of Form3)().PictureBox3.Image)
+                   Assert.True(form.IsDisposed)
                End Sub)
     End Sub
 
@@ -97,7 +106,9 @@ Public Class QualalinTests
     Public Sub PickSavesTheCardAndOpensTheCountdown()
         Ui.Run(Sub()
                    File.Delete(InfoFile)
-                   Dim screen = Pick(CardScreen(), 1)
+                   Dim cards = CardScreen()
+                   Dim screen = Pick(cards, 1)
+                   Assert.True(cards.IsDisposed)
                    Assert.Equal("きがえ", screen.Label8.Text)
                    Assert.Equal(160, screen.PictureBox1.Image.Width)
                    Dim saved = File.ReadAllText(InfoFile, Encoding.GetEncoding("Shift_JIS"))
@@ -108,14 +119,13 @@ Public Class QualalinTests
     End Sub
 
     <Fact>
-    Public Sub PickOnThePageBackFromTheFirstOpensTheCardShownAndLeavesItRepainting()
+    Public Sub PickOnThePageBackFromTheFirstOpensTheCardShown()
         Ui.Run(Sub()
                    Dim form = CardScreen()
                    Ui.Tap(form.Panel2)
                    Dim screen = Pick(form, 0)
                    Assert.Equal("そうじ", screen.Label8.Text)
                    Assert.Contains("<画像名>c15.gif<", File.ReadAllText(InfoFile, Encoding.GetEncoding("Shift_JIS")))
-                   Ui.Repaint(form)
                End Sub)
     End Sub
 
@@ -199,10 +209,14 @@ Public Class QualalinTests
                End Sub)
     End Sub
 
-    <Fact>
-    Public Sub TimeRunningOutOpensTheFinishScreenWhoseDekitaOpensTheCelebration()
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    <InlineData(2)>
+    <InlineData(3)>
+    Public Sub TimeRunningOutOpensTheFinishScreenWhoseDekitaOpensTheCelebration(shape As Integer)
         Ui.Run(Sub()
-                   Dim screen = Countdown(0, 0, 0, 1)
+                   Dim screen = Countdown(0, shape, 0, 1)
                    Tick(screen, 121)
                    Assert.Null(Ui.Open(Of Form5)())
                    Tick(screen, 1)
@@ -211,6 +225,7 @@ Public Class QualalinTests
                    Ui.Tap(finish.Panel1)
                    Ui.Tap(finish.Button3)
                    Assert.Equal("よくできました", Ui.Open(Of Form4)().Label2.Text)
+                   Assert.True(finish.IsDisposed)
                End Sub)
     End Sub
 
@@ -269,7 +284,7 @@ Public Class QualalinTests
     End Sub
 
     <Fact>
-    Public Sub SentakuOnTheCountdownReturnsToTheSavedPageAndLeavesItRepainting()
+    Public Sub SentakuOnTheCountdownClosesAndReturnsToTheSavedPage()
         Ui.Run(Sub()
                    Dim cards = CardScreen()
                    Ui.Tap(cards.Panel3)
@@ -277,9 +292,11 @@ Public Class QualalinTests
                    Ui.Tap(screen.PictureBox1)
                    Choices(screen)
                    Ui.Tap(screen.Button1)
-                   Assert.NotNull(Ui.Open(Of qualalin_welvira3)())
+                   Assert.True(screen.IsDisposed)
+                   Dim wait = Ui.Open(Of qualalin_welvira3)()
+                   Assert.NotNull(wait)
                    Assert.StartsWith("2/3 さんぽ", Page(NextCardScreen(cards)))
-                   Ui.Repaint(screen)
+                   Assert.True(wait.IsDisposed)
                End Sub)
     End Sub
 
@@ -295,6 +312,7 @@ Public Class QualalinTests
                    Dim party = Ui.Open(Of Form4)()
                    Ui.Tap(party.Panel1)
                    Ui.Tap(party.Button1)
+                   Assert.True(party.IsDisposed)
                    Dim again = NextCardScreen(cards)
                    Assert.StartsWith("2/3 さんぽ", Page(again))
                    screen = Pick(again, 1)
@@ -305,6 +323,7 @@ Public Class QualalinTests
                    Ui.Tap(finish.Panel1)
                    Ui.Tap(finish.Panel1)
                    Ui.Tap(finish.Button1)
+                   Assert.True(finish.IsDisposed)
                    Assert.StartsWith("2/3 さんぽ", Page(NextCardScreen(cards, again)))
                End Sub)
     End Sub
@@ -318,6 +337,7 @@ Public Class QualalinTests
                    Dim party = Ui.Open(Of Form4)()
                    Ui.Tap(party.Panel1)
                    Ui.Tap(party.Button2)
+                   Assert.True(party.IsDisposed)
                    Dim menu = Ui.Open(Of Form3)()
                    Assert.NotNull(menu.PictureBox3.Image)
                    Ui.Tap(screen.Button5)
@@ -325,6 +345,7 @@ Public Class QualalinTests
                    Ui.Tap(finish.Panel1)
                    Ui.Tap(finish.Panel1)
                    Ui.Tap(finish.Button2)
+                   Assert.True(finish.IsDisposed)
                    Assert.NotSame(menu, Ui.Open(Of Form3)())
                    Assert.NotNull(Ui.Open(Of Form3)().PictureBox3.Image)
                End Sub)

@@ -102,10 +102,4 @@ Public Module Ui
         closer.Start()
         Return closer
     End Function
-
-    ''' <summary>Repaints the form as the screen does; throws where a shown picture is disposed.</summary>
-    Public Sub Repaint(form As Form)
-        form.Refresh()
-        WaitFor(Function() True)
-    End Sub
 End Module
