@@ -157,10 +157,10 @@ Public Class Form1
         Dim showPic As PictureBox
         showPic = sender
         picNo = showPic.Text
-        Dim picNo2 As Integer = Integer.Parse(picNo)
+        Dim picIndex As Integer = Integer.Parse(picNo)
 
-        selectImageName = imageArray(picNo2)
-        selectTitle = altArray(picNo2)
+        selectImageName = imageArray(picIndex)
+        selectTitle = altArray(picIndex)
 
         showImage = selectImageName
         MsgBox("画像ファイル名=" & showImage & ControlChars.CrLf & "タイトル名は=" & selectTitle)
@@ -254,8 +254,7 @@ Public Class Form1
     ''' The button turns gray while pressed and returns to Gainsboro on release.
     ''' </summary>
     Private Sub Panel2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel2.MouseDown, Label2.MouseDown
-        Dim pressKey2 As Windows.Forms.MouseButtons = e.Button
-        Select Case pressKey2
+        Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
                 Panel2.BackColor = Color.Gray
         End Select
@@ -263,24 +262,21 @@ Public Class Form1
 
 
     Private Sub Panel2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel2.MouseUp, Label2.MouseUp
-        Dim pressKey2 As Windows.Forms.MouseButtons = e.Button
-        Select Case pressKey2
+        Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
                 Panel2.BackColor = Color.Gainsboro
         End Select
     End Sub
 
     Private Sub Panel3_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel3.MouseDown, Label3.MouseDown
-        Dim pressKey2 As Windows.Forms.MouseButtons = e.Button
-        Select Case pressKey2
+        Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
                 Panel3.BackColor = Color.Gray
         End Select
     End Sub
 
     Private Sub Panel3_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel3.MouseUp, Label3.MouseUp
-        Dim pressKey2 As Windows.Forms.MouseButtons = e.Button
-        Select Case pressKey2
+        Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
                 Panel3.BackColor = Color.Gainsboro
         End Select
