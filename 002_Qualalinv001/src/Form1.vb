@@ -1,6 +1,6 @@
 Imports System
 Imports System.Xml
-Imports system.drawing
+Imports System.Drawing
 Imports System.Drawing.Drawing2D
 
 Partial Public Class Form1
@@ -84,11 +84,9 @@ Partial Public Class Form1
                 Module1.PageNo = 1
             End If
 
-            Dim startIndex As Integer = Module1.beginNo
-            Dim lastIndex As Integer = Module1.lastNo
             ' no counts filled slots 1 to 6. A seventh iteration leaves the loop, so at most six
             ' cards are drawn.
-            For i As Integer = startIndex To lastIndex
+            For i As Integer = Module1.beginNo To Module1.lastNo
                 no = no + 1
                 Select Case no
                     Case 1
@@ -106,9 +104,8 @@ Partial Public Class Form1
                     Case Else
                         Exit For
                 End Select
-                ' y is the horizontal offset (28) and x the vertical offset (1).
-                Dim x As Integer = 1
-                Dim y As Integer = 28
+                Dim myPlusY As Integer = 1
+                Dim myPlusX As Integer = 28
                 ' The image, the caption and the PictureBox's Text all use index no-1+ImageNo, so a
                 ' click opens the card shown.
                 mImage = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\image70\" & imageArray(no - 1 + Module1.ImageNo).ToString())
@@ -121,7 +118,7 @@ Partial Public Class Form1
                     .Text = (no - 1 + Module1.ImageNo).ToString()
                     .Width = 70
                     .Height = 70
-                    .Location = New Point(myX + y, myY + x)
+                    .Location = New Point(myX + myPlusX, myY + myPlusY)
                     .Image = mImage
                 End With
 
@@ -134,7 +131,7 @@ Partial Public Class Form1
                     .Text = altArray(no - 1 + Module1.ImageNo)
                     ' The 110-wide caption starts 22 px left of the picture and one pixel below
                     ' its 70 px height.
-                    .Location = New Point(myX + y - 22, myY + x + 71)
+                    .Location = New Point(myX + myPlusX - 22, myY + myPlusY + 71)
                 End With
 
                 AddHandler pic.Click, AddressOf Picture_Click
@@ -160,10 +157,10 @@ Partial Public Class Form1
         Dim pic As PictureBox = CType(sender, PictureBox)
         picNo = pic.Text                                                                                  '画像番号をセット
         pic.BackColor = Color.Red                                                                         '選択した画像の背景色を「赤」にする
-        ' pic.Text holds the catalogue index of the card shown, not a page number.
-        Dim pageNo As Integer = Integer.Parse(picNo)
-        selectImageName = imageArray(pageNo)                                                              '選択した画像ファイル名をセット
-        Module1.selectTitle = altArray(pageNo)
+        ' pic.Text holds the catalogue index of the card shown.
+        Dim picIndex As Integer = Integer.Parse(picNo)
+        selectImageName = imageArray(picIndex)                                                            '選択した画像ファイル名をセット
+        Module1.selectTitle = altArray(picIndex)
         Module1.showImage = selectImageName
         Module1.begin = Module1.beginNo
         Module1.last = Module1.lastNo
@@ -178,7 +175,7 @@ Partial Public Class Form1
         ' below.
         WriteXML = New System.Xml.XmlTextWriter("\ﾒﾓﾘ ｶｰﾄﾞ\qualalinInfo.xml", System.Text.Encoding.GetEncoding("Shift_JIS"))
         With WriteXML                   'XMLデータの設定
-            .Formatting = 1             'Xmlの体裁（Xml.Formatting.Indented = 1、Xml.Formatting.None = 0）
+            .Formatting = Formatting.Indented 'Xmlの体裁
             .Indentation = 3            'Xmlのインデント
             '***********************************************************************************
             'XMLヘッダーを記述
