@@ -755,9 +755,6 @@ Public Class Form2
 
     Public Sub go()
 
-        Dim FunTime As System.Drawing.Point
-        Dim Funtype As String
-
         ComboBox_VisibleTrue()
 
         'comboBox3（色の選択）が空の場合は、強制で色は赤
@@ -824,16 +821,13 @@ Public Class Form2
         myTimer.Enabled = True
 
         '円なのか四角なのかをチェック
-        Funtype = ComboBox2.Text
-
-        Select Case Funtype
+        Select Case ComboBox2.Text
 
             Case "円"
 
                 PictureBox3.Visible = True
                 check = 1
-                FunTime = New Point(8, 304 - 14)
-                PictureBox3.Location = FunTime
+                PictureBox3.Location = New Point(8, 304 - 14)
                 ' Each call to go adds a handler and never removes one. ValueSetting replaces
                 ' myTimer with a new Timer, so handlers from an earlier run do not fire on the
                 ' next one.
@@ -844,8 +838,7 @@ Public Class Form2
 
                 PictureBox3.Visible = True
                 check = 2
-                FunTime = New Point(5, 304 - 14)
-                PictureBox3.Location = FunTime
+                PictureBox3.Location = New Point(5, 304 - 14)
 
                 AddHandler myTimer.Tick, AddressOf Timer1_Tick
                 PictureBox3.Image = MakeBitmapSquareFirst(PictureBox1.Width, PictureBox1.Height)
@@ -854,8 +847,7 @@ Public Class Form2
 
                 PictureBox3.Visible = True
                 check = 3
-                FunTime = New Point(9, 304 - 14)
-                PictureBox3.Location = FunTime
+                PictureBox3.Location = New Point(9, 304 - 14)
 
                 AddHandler myTimer.Tick, AddressOf Timer1_TickRect
                 PictureBox3.Image = MakeBitmapRectFirst(PictureBox1.Width, PictureBox1.Height)
@@ -865,8 +857,7 @@ Public Class Form2
 
                 PictureBox3.Visible = True
                 check = 5
-                FunTime = New Point(27, 304 - 14)
-                PictureBox3.Location = FunTime
+                PictureBox3.Location = New Point(27, 304 - 14)
 
                 AddHandler myTimer.Tick, AddressOf Timer1_ColorProgress
                 PictureBox3.Image = MakeColorProgressFirst(PictureBox1.Width, PictureBox1.Height)
@@ -889,11 +880,7 @@ Public Class Form2
     ''' this form.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim tavType As String
-
-        tavType = ComboBox2.Text
-
-        Select Case tavType
+        Select Case ComboBox2.Text
 
             Case "四角"
                 PictureBox3.Image = MakeBitmapSquare(PictureBox1.Width, PictureBox1.Height)
@@ -910,11 +897,7 @@ Public Class Form2
 #Region " Timer1_TickCircle(円)"
 
     Private Sub Timer1_TickCircle(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim tavType As String
-
-        tavType = ComboBox2.Text
-
-        Select Case tavType
+        Select Case ComboBox2.Text
 
             Case "円"
 
@@ -936,11 +919,7 @@ Public Class Form2
 #Region " Timer1_TickRect(長方)"
 
     Private Sub Timer1_TickRect(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim tavType As String
-
-        tavType = ComboBox2.Text
-
-        Select Case tavType
+        Select Case ComboBox2.Text
 
             Case "長方"
                 PictureBox3.Image = MakeBitmapRect(PictureBox1.Width, PictureBox1.Height)
@@ -956,11 +935,7 @@ Public Class Form2
 #Region " Timer1_ColorProgress(棒)"
 
     Private Sub Timer1_ColorProgress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim tavType As String
-
-        tavType = ComboBox2.Text
-
-        Select Case tavType
+        Select Case ComboBox2.Text
             Case "色棒"
                 PictureBox3.Image = MakeColorProgress(PictureBox1.Width, PictureBox1.Height)
 
@@ -977,12 +952,8 @@ Public Class Form2
 
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
 
-        Dim volume As String
-
-        volume = ComboBox3.Text
-
         ' Any other text leaves the previous colour in place.
-        Select Case volume
+        Select Case ComboBox3.Text
 
             Case "赤"
                 selectColor = Color.Red
@@ -1086,11 +1057,7 @@ Public Class Form2
 
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
 
-        Dim figure As String
-
-        figure = ComboBox2.Text
-
-        Select Case figure
+        Select Case ComboBox2.Text
 
             ' The bar routine ignores blinkNo, so blinking is forced to なし and locked.
             Case "色棒"
