@@ -27,7 +27,7 @@ Public Class Form3
         If File.Exists("\ﾒﾓﾘ ｶｰﾄﾞ\qualalinInfo.xml") And topSelectCheck = 3434 Then
             allNo = 1
             xReader = New XmlTextReader("\ﾒﾓﾘ ｶｰﾄﾞ\qualalinInfo.xml")
-            ' Nothing stops the reader from resolving external resources such as a DTD.
+            ' With no resolver, the reader resolves no external resource such as a DTD.
             xReader.XmlResolver = Nothing
             ' Elements may come in any order. If a name appears twice, the later value overwrites
             ' the earlier one.
@@ -65,40 +65,24 @@ Public Class Form3
 
             '---必要な画像の設定
             'カレンダー
-            Dim ImagePic0 As System.Drawing.Image
             ' New Bitmap throws if any of these files is missing, so the menu stops loading.
-            ImagePic0 = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\calendar_off.gif")
-            PictureBox1.Image = ImagePic0
+            PictureBox1.Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\calendar_off.gif")
 
             'スケジューラー
-            Dim ImagePic1 As System.Drawing.Image
-            ImagePic1 = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\scheduler_off.gif")
-            PictureBox2.Image = ImagePic1
+            PictureBox2.Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\scheduler_off.gif")
 
             'タイマー
-            Dim ImagePic3 As System.Drawing.Image
-            ' Variable numbers do not match box numbers: ImagePic3 goes to PictureBox3 and
-            ' ImagePic2 to PictureBox4.
-            ImagePic3 = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\timer.gif")
-            PictureBox3.Image = ImagePic3
+            PictureBox3.Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\timer.gif")
 
             'カード
-            Dim ImagePic2 As System.Drawing.Image
-            ImagePic2 = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\card_off.gif")
-            PictureBox4.Image = ImagePic2
+            PictureBox4.Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\card_off.gif")
 
 
-            Dim ImagePic4 As System.Drawing.Image
-            ImagePic4 = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\qualalin_logo.gif")
-            PictureBox5.Image = ImagePic4
+            PictureBox5.Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\qualalin_logo.gif")
 
-            Dim ImagePic5 As System.Drawing.Image
-            ImagePic5 = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\cite.gif")
-            PictureBox6.Image = ImagePic5
+            PictureBox6.Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\cite.gif")
 
-            Dim ImagePic6 As System.Drawing.Image
-            ImagePic6 = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\welvira.gif")
-            PictureBox7.Image = ImagePic6
+            PictureBox7.Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\welvira.gif")
 
 
             '待ち画面に遷移するための画像

@@ -23,16 +23,14 @@ Public Class Form4
         XMLReader.Close()
 
         '写真表示
-        Dim img As Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\image70\" & showImage)
-        Me.PictureBox1.Image = img
+        Me.PictureBox1.Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\image70\" & showImage)
         Me.Label1.Text = selectTitle
 
         'メッセージ
         Label2.Text = message
 
         '花火
-        Dim img_hana As Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\image70\flower.gif")
-        PictureBox2.Image = img_hana
+        PictureBox2.Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\image70\flower.gif")
 
 
         '音声
@@ -56,14 +54,14 @@ Public Class Form4
         PageNo = dummyPageNo
         ' The TOP button resets this to 0, so only this path leaves the marker set.
         topSelectCheck = 3434 'フォーム１に行った時にタイトルの文字の変更
-        Form4Close()
-        Dim Form2 As New waiting()
-        Form2.Show()
+        form4Close()
+        Dim myWaiting As New waiting()
+        myWaiting.Show()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         topSelectCheck = 0
-        Form4Close()
+        form4Close()
         Dim Form3 As New Form3()
         Form3.Show()
     End Sub

@@ -6,8 +6,7 @@ Public Class Form5
         Me.WindowState = FormWindowState.Maximized
 
         '写真表示
-        Dim img As Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\image70\" & showImage)
-        Me.PictureBox1.Image = img
+        Me.PictureBox1.Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\image70\" & showImage)
         ' showImage and selectTitle come from the shared module and must be set before this form
         ' opens.
         Me.Label1.Text = selectTitle
@@ -33,14 +32,14 @@ Public Class Form5
         lastNo = last
         PageNo = dummyPageNo
         topSelectCheck = 3434 'フォーム１に行った時にタイトルの文字の変更
-        Form5Close()
-        Dim Form2 As New waiting()
-        Form2.Show()
+        form5Close()
+        Dim myWaiting As New waiting()
+        myWaiting.Show()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' Unlike Form4's TOP button, this leaves topSelectCheck unchanged.
-        Form5Close()
+        form5Close()
         Dim Form3 As New Form3()
         Form3.Show()
     End Sub

@@ -19,11 +19,9 @@ Public Class qualalin_welvira3
 
         WindowState = FormWindowState.Maximized
         '---ウェイティング画像の設定
-        Dim ImagePic As System.Drawing.Image
         ' New Bitmap throws if this file is missing from the memory card, so the screen stops
         ' loading.
-        ImagePic = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\waiting.gif")
-        PictureBox1.Image = ImagePic
+        PictureBox1.Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\waiting.gif")
 
         ProgressBar1.Value = 0
         ' With 20 steps and a 10 ms interval, the bar fills after at least about 200 ms.

@@ -15,13 +15,11 @@ Public Class waiting
 
     Private myTimer As Timer
     Private myForm1 As Form1
-    Private Sub qualalin_welvira3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub waiting_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         WindowState = FormWindowState.Maximized
         myForm1 = New Form1()
 
-        Dim ImagePic As System.Drawing.Image
-        ImagePic = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\waiting.gif")
-        PictureBox1.Image = ImagePic
+        PictureBox1.Image = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\waiting.gif")
 
         ProgressBar1.Value = 0
         ' With 50 steps and a 20 ms interval, the bar fills after at least about one second.
