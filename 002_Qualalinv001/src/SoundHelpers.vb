@@ -1,5 +1,5 @@
 Imports System
-Imports System.runtime.InteropServices 
+Imports System.Runtime.InteropServices
 ''' <summary>
 ''' Wraps the Windows CE PlaySound function from coredll.dll.
 ''' </summary>
