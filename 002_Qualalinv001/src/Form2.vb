@@ -1134,7 +1134,7 @@ Public Class Form2
 
 #Region " PictureBox1 Click "
 
-    Private Sub PictureBox1_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
+    Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
         PanelButtonNo = 0
 
         Panel2.Enabled = True

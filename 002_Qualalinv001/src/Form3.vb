@@ -86,8 +86,8 @@ Public Class Form3
 
 
             '待ち画面に遷移するための画像
-            Dim ImagePic99 As System.Drawing.Image
-            ImagePic99 = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\waiting.gif")
+            Dim waitingImage As System.Drawing.Image
+            waitingImage = New Bitmap("\ﾒﾓﾘ ｶｰﾄﾞ\menu_rough\waiting.gif")
         End If
     End Sub
 
