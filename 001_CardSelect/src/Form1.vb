@@ -199,14 +199,20 @@ Public Class Form1
         End With
     End Sub
 
-    Sub NextButton()
-        imageNo += imageCount
-        ' The previous page's boxes, labels and pictures are disposed and removed first, so new
-        ' boxes do not stack on old ones.
+    ''' <summary>
+    ''' Disposes the shown page's boxes, labels and pictures, so the next page's boxes do not stack
+    ''' on them.
+    ''' </summary>
+    Sub DisposePage()
         For i As Integer = Panel1.Controls.Count - 1 To 0 Step -1
             If TypeOf Panel1.Controls(i) Is PictureBox Then CType(Panel1.Controls(i), PictureBox).Image.Dispose()
             Panel1.Controls(i).Dispose()
         Next
+    End Sub
+
+    Sub NextButton()
+        imageNo += imageCount
+        DisposePage()
         Panel1.Controls.Clear()
         ' Equals imageNo / 6 + 1 for multiples of six. For example, imageNo 12 gives page 3.
         pageNo = (imageNo + imageCount) / imageCount
@@ -221,10 +227,7 @@ Public Class Form1
         Else
             imageNo -= imageCount
         End If
-        For i As Integer = Panel1.Controls.Count - 1 To 0 Step -1
-            If TypeOf Panel1.Controls(i) Is PictureBox Then CType(Panel1.Controls(i), PictureBox).Image.Dispose()
-            Panel1.Controls(i).Dispose()
-        Next
+        DisposePage()
         Panel1.Controls.Clear()
         pageNo = (imageNo / imageCount) + 1
         ImageShowGo()

@@ -217,14 +217,20 @@ Partial Public Class Form1
 
     End Sub
 
-    Sub NextButton()
-        Module1.ImageNo = Module1.ImageNo + imageCount
-        ' The previous page's cards and their pictures are disposed and removed before the new
-        ' ones are added.
+    ''' <summary>
+    ''' Disposes the shown page's boxes, labels and pictures, so the next page's boxes do not stack
+    ''' on them.
+    ''' </summary>
+    Sub DisposePage()
         For i As Integer = Panel1.Controls.Count - 1 To 0 Step -1
             If TypeOf Panel1.Controls(i) Is PictureBox Then CType(Panel1.Controls(i), PictureBox).Image.Dispose()
             Panel1.Controls(i).Dispose()
         Next
+    End Sub
+
+    Sub NextButton()
+        Module1.ImageNo = Module1.ImageNo + imageCount
+        DisposePage()
         Panel1.Controls.Clear()
         ' Computed after the increment: ImageNo 0 becomes 6, so PageNo is 12/6 = 2.
         Module1.PageNo = (Module1.ImageNo + imageCount) / imageCount                         '現在のページ№をセット
@@ -240,10 +246,7 @@ Partial Public Class Form1
         Else
             Module1.ImageNo = Module1.ImageNo - imageCount
         End If
-        For i As Integer = Panel1.Controls.Count - 1 To 0 Step -1
-            If TypeOf Panel1.Controls(i) Is PictureBox Then CType(Panel1.Controls(i), PictureBox).Image.Dispose()
-            Panel1.Controls(i).Dispose()
-        Next
+        DisposePage()
         Panel1.Controls.Clear()
         Module1.PageNo = Module1.ImageNo / imageCount + 1                               '現在のページ№をセット
         Module1.allNo = 0
